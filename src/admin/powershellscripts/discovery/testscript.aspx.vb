@@ -251,7 +251,7 @@ Partial Class admin_powershellscripts_discovery_testscript
             Response.Redirect("/error/nonsecurityadmin.aspx", True)
         End If 
 
-        Dim HostsString As String = Hosts.Text
+        Dim HostsString As String = Hosts.Text.Replace(vbCr, "")
 
         Dim ScriptToTest As String = HiddenScript.InnerText
         If RestrictedFeatures.QueryRestrictedFeature("ScriptModifications") = True
