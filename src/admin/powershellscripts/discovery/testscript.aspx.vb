@@ -346,9 +346,9 @@ Partial Class admin_powershellscripts_discovery_testscript
     Private Function LineCount(ByVal strInput As String) As Long
         ' http://www.aspfaq.com/show.asp?id=2094
 
-        Dim bacon As New Regex(ControlChars.Lf, RegexOptions.Multiline)
-        Dim eggs As MatchCollection = bacon.Matches(strInput)
-        Return eggs.Count + 1
+        Dim LineFeedPattern As New Regex(ControlChars.Lf, RegexOptions.Multiline)
+        Dim LineFeeds As MatchCollection = LineFeedPattern.Matches(strInput)
+        Return LineFeeds.Count + 1
 
     End Function
 
