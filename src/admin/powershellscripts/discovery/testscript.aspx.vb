@@ -260,7 +260,7 @@ Partial Class admin_powershellscripts_discovery_testscript
 
         Dim theHostName As String
 
-        For Each theHostName In HostsString.Split(New [Char]() {Microsoft.VisualBasic.Chr(10)})
+        For Each theHostName In HostsString.Split(New [Char]() {ControlChars.Lf})
             If Not theHostName = "" Or ScriptName.Text = "Discover Active Directory Accounts"
                 Dim PowerShellScriptToRun As String = ScriptToTest
                 
