@@ -66,7 +66,7 @@ Partial Class admin_powershellscripts_discovery_testscript
         dt = Passwordstate.OperatingSystem.QueryWindowsLinuxOperatingSystems()
 
         If dt.Rows.Count = 0 Then
-            System.Web.HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " &  System.Reflection.MethodBase.GetCurrentMethod().Name.ToString 
+            System.Web.HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " &  System.Reflection.MethodBase.GetCurrentMethod().Name
             Response.Redirect("/error/recordnotfound.aspx", False) 
         Else
             For Each dr As DataRow in dt.Rows
@@ -93,7 +93,7 @@ Partial Class admin_powershellscripts_discovery_testscript
         dt = Script.QueryDiscoveryScripts(Request.QueryString("ScriptID"))
 
         If dt.Rows.Count = 0 Then
-            System.Web.HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " &  System.Reflection.MethodBase.GetCurrentMethod().Name.ToString 
+            System.Web.HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " &  System.Reflection.MethodBase.GetCurrentMethod().Name
             Response.Redirect("/error/recordnotfound.aspx", False) 
         Else
             For Each dr As DataRow in dt.Rows
@@ -322,7 +322,7 @@ Partial Class admin_powershellscripts_discovery_testscript
             End If
 
         Catch ex As Exception
-            Return ex.Message.ToString()
+            Return ex.Message
         End Try
 
         Return sb.ToString()
@@ -361,18 +361,18 @@ Partial Class admin_powershellscripts_discovery_testscript
 
         ScriptText = Replace(ScriptText, "[HostName]", Common.EscapeSingleQuotes(HostName) )
         ScriptText = Replace(ScriptText, "[Dependencies]", Common.EscapeSingleQuotes(Dependencies) )
-        ScriptText = Replace(ScriptText, "[SQLInstanceName]", Common.EscapeSingleQuotes(InstanceName.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[ServiceName]", Common.EscapeSingleQuotes(ServiceName.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[DatabasePort]", Common.EscapeSingleQuotes(SQLPort.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[RemoteConnectionPort]", Common.EscapeSingleQuotes(Port.Text.ToString()) )
+        ScriptText = Replace(ScriptText, "[SQLInstanceName]", Common.EscapeSingleQuotes(InstanceName.Text) )
+        ScriptText = Replace(ScriptText, "[ServiceName]", Common.EscapeSingleQuotes(ServiceName.Text) )
+        ScriptText = Replace(ScriptText, "[DatabasePort]", Common.EscapeSingleQuotes(SQLPort.Text) )
+        ScriptText = Replace(ScriptText, "[RemoteConnectionPort]", Common.EscapeSingleQuotes(Port.Text) )
         ScriptText = Replace(ScriptText, "[PasswordstateBinFolderPath]", PasswordstateBinFolderPath )
         ScriptText = Replace(ScriptText, "[OperatingSystem]", Common.EscapeSingleQuotes(OperatingSystems.SelectedValue) )
-        ScriptText = Replace(ScriptText, "[AccountsToDiscover]", Common.EscapeSingleQuotes(AccountsToDiscover.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[AdminGroupName]", Common.EscapeSingleQuotes(AdminGroupName.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[AccountsToExclude]", Common.EscapeSingleQuotes(AccountsToExclude.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[PrivilegedAccountUserName]", Common.EscapeSingleQuotes(PrivilegedAccountUserName.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[PrivilegedAccountPassword]", Common.EscapeSingleQuotes(PrivilegedAccountPassword.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[EnablePassword]", Common.EscapeSingleQuotes(EnablePassword.Text.ToString()) )
+        ScriptText = Replace(ScriptText, "[AccountsToDiscover]", Common.EscapeSingleQuotes(AccountsToDiscover.Text) )
+        ScriptText = Replace(ScriptText, "[AdminGroupName]", Common.EscapeSingleQuotes(AdminGroupName.Text) )
+        ScriptText = Replace(ScriptText, "[AccountsToExclude]", Common.EscapeSingleQuotes(AccountsToExclude.Text) )
+        ScriptText = Replace(ScriptText, "[PrivilegedAccountUserName]", Common.EscapeSingleQuotes(PrivilegedAccountUserName.Text) )
+        ScriptText = Replace(ScriptText, "[PrivilegedAccountPassword]", Common.EscapeSingleQuotes(PrivilegedAccountPassword.Text) )
+        ScriptText = Replace(ScriptText, "[EnablePassword]", Common.EscapeSingleQuotes(EnablePassword.Text) )
         ScriptText = Replace(ScriptText, "[KeyType]", Common.EscapeSingleQuotes(KeyType.SelectedValue) )
         ScriptText = Replace(ScriptText, "[PrivilegedAccountPassPhrase]", Common.EscapeSingleQuotes(PassPhrase.Text) )
         ScriptText = Replace(ScriptText, "[PrivilegedAccountPrivateKey]", Common.EscapeSingleQuotes(PrivateKey.Text) )
@@ -380,9 +380,9 @@ Partial Class admin_powershellscripts_discovery_testscript
         ScriptText = Replace(ScriptText, "[OpenTimeout]", Common.EscapeSingleQuotes(System.Web.HttpContext.Current.Session("OpenTimeout")) )
         ScriptText = Replace(ScriptText, "[OperationTimeout]", Common.EscapeSingleQuotes(System.Web.HttpContext.Current.Session("OperationTimeout")) )
         ScriptText = Replace(ScriptText, "[ODPNETFolder]", Common.EscapeSingleQuotes(System.Web.HttpContext.Current.Session("ODPNETFolder")) )
-        ScriptText = Replace(ScriptText, "[FQDN]", Common.EscapeSingleQuotes(FQDN.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[OrganizationalUnit]", Common.EscapeSingleQuotes(OU.Text.ToString()) )
-        ScriptText = Replace(ScriptText, "[SecurityGroup]", Common.EscapeSingleQuotes(SecurityGroup.Text.ToString()) )
+        ScriptText = Replace(ScriptText, "[FQDN]", Common.EscapeSingleQuotes(FQDN.Text) )
+        ScriptText = Replace(ScriptText, "[OrganizationalUnit]", Common.EscapeSingleQuotes(OU.Text) )
+        ScriptText = Replace(ScriptText, "[SecurityGroup]", Common.EscapeSingleQuotes(SecurityGroup.Text) )
 
         Return ScriptText
     End Function
