@@ -60,8 +60,7 @@ Partial Class admin_powershellscripts_discovery_testscript
     
     Public Sub QueryOperatingSystems()
         Dim x As Integer = 0
-        Dim dt As New datatable
-        Dim strValue As String = ""
+        Dim dt As DataTable
 
         dt = Passwordstate.OperatingSystem.QueryWindowsLinuxOperatingSystems()
 
@@ -87,8 +86,7 @@ Partial Class admin_powershellscripts_discovery_testscript
     End Sub
 
     Public Sub PopulateFields()
-        Dim strValue As String = ""
-        Dim dt As New datatable
+        Dim dt As DataTable
 
         dt = Script.QueryDiscoveryScripts(Request.QueryString("ScriptID"))
 
@@ -293,9 +291,7 @@ Partial Class admin_powershellscripts_discovery_testscript
 
     Public Function RunPowerShellScript(ByVal scriptText As String) As String
         Dim sb As New StringBuilder()
-        Dim AllOkay As Boolean = True
-
-        AllOkay = CheckForReservedWords(scriptText)
+        Dim AllOkay As Boolean = CheckForReservedWords(scriptText)
 
         Try
             If AllOkay Then
